@@ -148,9 +148,9 @@ Public Class GUI
         Dim y_val As UInteger
         Dim z_val As UInteger
 
-        x_val = CByte(Buffer(0) << 0) + Buffer(1)
-        y_val = CByte(Buffer(2) << 0) + Buffer(3)
-        z_val = CByte(Buffer(4) << 0) + Buffer(5)
+        x_val = (CInt(Buffer(0)) << 8) Or Buffer(1)
+        y_val = (CInt(Buffer(2)) << 8) Or Buffer(3)
+        z_val = (CInt(Buffer(4)) << 8) Or Buffer(5)
 
         ' The bars have Maximum 400, and a ProgressBar throws ArgumentOutOfRangeException for a
         ' Value outside its range.
@@ -287,7 +287,7 @@ Public Class GUI
         StandardSetupPacket.RequestType = &H40
         StandardSetupPacket.Request = &H49
         StandardSetupPacket.Index = &H0
-        StandardSetupPacket.Length = &H0
+        StandardSetupPacket.Length = &H5
         StandardSetupPacket.Value = &H5
 
         Status = USB_API.usb_ControlTransfer(StandardSetupPacket, Buffer, 5, BytesTransferred)
