@@ -111,8 +111,9 @@ Public Module USB_API
         End If
         ' Two bytes an axis, high byte first, in x, y, z order.
         For axis As Integer = 0 To 2
-            Buffer(2 * axis) = (CInt(axes(axis)) >> 8) And &HFF
-            Buffer(2 * axis + 1) = CInt(axes(axis)) And &HFF
+            Dim reading As Integer = CInt(axes(axis))
+            Buffer(2 * axis) = (reading >> 8) And &HFF
+            Buffer(2 * axis + 1) = reading And &HFF
         Next
         LengthTransferred = 6
         usb_ReadPipe = True
