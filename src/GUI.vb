@@ -45,7 +45,7 @@ Public Class GUI
         Dim cfTextBuffer As New System.Text.UTF8Encoding
         Buffer = cfTextBuffer.GetBytes(uart_textbox.Text)
 
-        If uart_bulk_transfer(Buffer, uart_textbox.TextLength) = False Then
+        If uart_bulk_transfer(Buffer, Buffer.Length) = False Then
             MsgBox("Bulk error")
             Exit Sub
         End If

@@ -108,9 +108,9 @@ Public Class GUITests
         form.uart_textbox.Text = "hello"
         Assert.Equal("5", form.number_of_charecters.Text)
         click(form.send_button)
-        form.uart_textbox.Text = "world"
+        form.uart_textbox.Text = "wörld"
         click(form.send_button)
-        Assert.Equal("helloworld", File.ReadAllText(Path.Combine(board, "uart")))
+        Assert.Equal("hellowörld", File.ReadAllText(Path.Combine(board, "uart")))
         Assert.Empty(messages)
     End Sub
 
