@@ -83,6 +83,11 @@ Public Class GUI
         minute_reg = Val(minutes_text.Text)
         second_reg = Val(seconds_text.Text)
 
+        If day_reg < 0 Or hour_reg < 0 Or minute_reg < 0 Or second_reg < 0 Then
+            MsgBox("Days, hours, minutes and seconds cannot be negative")
+            Exit Sub
+        End If
+
         ' 65535 is the most two bytes can hold. Hours, minutes and seconds each fit one byte once
         ' within their limits.
         If day_reg > 65535 Then

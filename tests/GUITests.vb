@@ -143,6 +143,7 @@ Public Class GUITests
             New String() {"1", "x", "1", "1", "Hours must be an integer"},
             New String() {"1", "1", "1.x", "1", "Minutes must be an integer"},
             New String() {"1", "1", "1", " ", "Seconds must be an integer"},
+            New String() {"1", "-1", "1", "1", "Days, hours, minutes and seconds cannot be negative"},
             New String() {"65536", "1", "1", "1", "Days cannot be greater than 65535"},
             New String() {"1", "24", "1", "1", "Hours cannot be greater than 23"},
             New String() {"1", "1", "60", "1", "Minutes cannot be greater than 59"},
