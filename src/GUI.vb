@@ -20,13 +20,12 @@ Public Class GUI
             Exit Sub
         End If
 
+        ' Set once the open succeeds, so that FormClosing frees the device even when the pipe
+        ' setup fails.
+        open_device = 1
         If usb_endpoint_init() = False Then
             MsgBox("USB descriptor error")
             Me.Close()
-        Else
-            ' Set only after both the open and the pipe setup succeed. FormClosing frees the
-            ' device only while this is 1.
-            open_device = 1
         End If
     End Sub
 
@@ -218,7 +217,11 @@ Public Class GUI
         Dim Value As UInteger = 5
 
         Status = USB_API.usb_QueryPipe(0, 0, usb_ep0)
-        Status = USB_API.usb_QueryPipe(0, 1, usb_ep1)
+        Status = USB_API.usb_QueryPipe(0, 1, usb_ep1) And Status
+        If Status = False Then
+            usb_endpoint_init = False
+            Exit Function
+        End If
 
         'set ep0 read pipe timeout
         Status = USB_API.usb_SetPipePolicy(usb_ep0.PipeId, 3, 4, Value)
@@ -228,7 +231,7 @@ Public Class GUI
         interrupt_timer.Enabled = True
 
         'set ep1 read pipe timeout
-        Status = USB_API.usb_SetPipePolicy(usb_ep1.PipeId, 3, 4, Value)
+        Status = USB_API.usb_SetPipePolicy(usb_ep1.PipeId, 3, 4, Value) And Status
 
         usb_endpoint_init = Status
     End Function
