@@ -41,8 +41,8 @@ Public Class GUI
 
     Private Sub send_button_MouseClick(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles send_button.MouseClick
         Dim Buffer() As Byte
-        Dim cfTextBuffer As New System.Text.UTF8Encoding
-        Buffer = cfTextBuffer.GetBytes(uart_textbox.Text)
+        Dim text_encoding As New System.Text.UTF8Encoding
+        Buffer = text_encoding.GetBytes(uart_textbox.Text)
 
         If uart_bulk_transfer(Buffer, Buffer.Length) = False Then
             MsgBox("Bulk error")
