@@ -135,10 +135,10 @@ Public Class GUI
             Exit Sub
         End If
         ' Reverses the set_time packing: &H03, &HE8 gives (3 << 8) Or 232 = 1000.
-        days_text.Text = CStr((CInt(Buffer(0)) << 8) Or Buffer(1))
-        hours_text.Text = CStr(Buffer(2))
-        minutes_text.Text = CStr(Buffer(3))
-        seconds_text.Text = CStr(Buffer(4))
+        days_text.Text = (CInt(Buffer(0)) << 8) Or Buffer(1)
+        hours_text.Text = Buffer(2)
+        minutes_text.Text = Buffer(3)
+        seconds_text.Text = Buffer(4)
     End Sub
 
     Private Sub interrupt_timer_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles interrupt_timer.Tick
@@ -158,9 +158,9 @@ Public Class GUI
 
         ' The bars have Maximum 400, and a ProgressBar throws ArgumentOutOfRangeException for a
         ' Value outside its range.
-        x_bar.Value = CInt(x_val)
-        y_bar.Value = CInt(y_val)
-        z_bar.Value = CInt(z_val)
+        x_bar.Value = x_val
+        y_bar.Value = y_val
+        z_bar.Value = z_val
     End Sub
 
     Private Sub usb_device_interrupt_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles usb_device_interrupt.Tick
